@@ -23,7 +23,7 @@ Partial Public Class frmComboExample
     Dim drCustomers As SqlDataReader
 
     ''' <summary>
-    ''' Opened once per form, not per click; an unreachable server raises the error while loading.
+    ''' Opened first while loading, so an unreachable server raises the error then.
     ''' </summary>
     Private Sub frmComboExample_Load(ByVal sender As System.Object, ByVal _
         e As System.EventArgs) Handles MyBase.Load
@@ -32,13 +32,14 @@ Partial Public Class frmComboExample
     End Sub
 
     ''' <summary>
-    ''' Relies on the connection opened in Load. Names are added after any already in the list, in
-    ''' the query's alphabetical order.
+    ''' Uses the connection opened in Load, or reopens it once an earlier click's reader has closed it.
+    ''' Names are added after any already in the list, in the query's alphabetical order.
     ''' </summary>
     Private Sub btnGetCustInfo_Click(ByVal sender As System.Object, ByVal _
         e As System.EventArgs) Handles btnGetCustInfo.Click
         ' Execute the DataReader, with a CloseConnection argument so that 
         ' the DataReader closes the connection when it closes.
+        If cnNWind.State = ConnectionState.Closed Then cnNWind.Open()
         drCustomers = cmdSelect.ExecuteReader(CommandBehavior.CloseConnection)
 
         ' Prevent control updates until the combo box is fully populated.
@@ -51,6 +52,8 @@ Partial Public Class frmComboExample
             ' throw here.
             ComboBox1.Items.Add(drCustomers.GetString(0))
         Loop
+        ' Closing the DataReader also closes the connection.
+        drCustomers.Close()
 
         ' Allow control updates once the combo box is fully populated.
         ComboBox1.EndUpdate()

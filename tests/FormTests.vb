@@ -7,13 +7,16 @@ Public Class FormTests
     End Function
 
     <Fact>
-    Public Sub GetCustomersAddsTheCompanyNamesInOrderAfterTheItemsThere()
+    Public Sub GetCustomersAddsTheCompanyNamesInOrderAfterTheItemsThereOnEachClick()
         Dim form = ShownForm()
         Dim combo = CType(form.Controls("ComboBox1"), ComboBox)
         combo.Items.Add("Already there")
+        Dim names = {"Alpine Ropes", "Corvid Books", "Harbor Lights Bakery", "Millstone Grains", "Zephyr Kites"}
         CType(form.Controls("btnGetCustInfo"), Button).PerformClick()
-        Assert.Equal({"Already there", "Alpine Ropes", "Corvid Books", "Harbor Lights Bakery", "Millstone Grains", "Zephyr Kites"},
-                     combo.Items.Cast(Of String)())
+        Assert.Equal({"Already there"}.Concat(names), combo.Items.Cast(Of String)())
+        ' A second click loads the list again, after what the first one added.
+        CType(form.Controls("btnGetCustInfo"), Button).PerformClick()
+        Assert.Equal({"Already there"}.Concat(names).Concat(names), combo.Items.Cast(Of String)())
         form.Dispose()
     End Sub
 
